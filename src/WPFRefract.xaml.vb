@@ -1,0 +1,5 @@
+''' <summary>
+''' This code-behind has no members; the XAML holds only an empty Grid.
+''' </summary>
+Class WPFRefract
+End Class
