@@ -960,7 +960,7 @@ Partial Public Class MainWindow
                 SaveAsFile()
                 ValretroLogAppend("Lift Extraction Saved & Reloading File")
                 ValretroLibraryVB.LiftExtraction.Extract = False
-                Threading.Thread.Sleep(1000)
+                System.Threading.Thread.Sleep(1000)
 
                 ' Re-reads the file just saved, so the window then shows the extracted stack.
                 GlobalBribeLor.StackSys.FileIOTop("READ")
