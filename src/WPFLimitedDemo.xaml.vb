@@ -29,4 +29,8 @@ Class WPFLimitedDemo
             Blank = True
         End If
     End Sub
+
+    Private Sub BtnSave_Click(sender As Object, e As RoutedEventArgs) Handles BtnSave.Click
+        Close()
+    End Sub
 End Class
