@@ -41,10 +41,6 @@ Namespace ValretroLibraryVB
             Me.FontSize = fontSize
             Dim panel As New StackPanel With {.Margin = New Thickness(4)}
             Content = New ScrollViewer With {.Content = panel, .VerticalScrollBarVisibility = ScrollBarVisibility.Auto}
-            If TypeOf source Is Collections.IList Then
-                panel.Children.Add(ListGrid(CType(source, Collections.IList)))
-                Exit Sub
-            End If
             Dim grid As New Grid
             grid.ColumnDefinitions.Add(New ColumnDefinition With {.Width = GridLength.Auto})
             grid.ColumnDefinitions.Add(New ColumnDefinition With {.Width = New GridLength(160)})
@@ -76,7 +72,11 @@ Namespace ValretroLibraryVB
                 _rows.Add(Tuple.Create(p, editor))
             Next
             panel.Children.Add(grid)
-            For Each p In source.GetType.GetProperties.Where(Function(x) x.CanRead AndAlso x.GetIndexParameters.Length = 0 AndAlso x.GetCustomAttribute(Of XmlIgnoreAttribute) Is Nothing)
+            If TypeOf source Is Collections.IList Then
+                panel.Children.Add(ListGrid(CType(source, Collections.IList)))
+                Exit Sub
+            End If
+            For Each p In source.GetType.GetProperties.Where(Function(x) x.CanRead AndAlso x.CanWrite AndAlso x.GetIndexParameters.Length = 0 AndAlso x.GetCustomAttribute(Of XmlIgnoreAttribute) Is Nothing)
                 Dim value = p.GetValue(source)
                 If TypeOf value Is Collections.IList AndAlso Not TypeOf value Is Array Then
                     panel.Children.Add(New TextBlock With {.Text = CType(value, IUserInput).Title, .FontWeight = FontWeights.Bold, .Margin = New Thickness(0, 8, 0, 2)})

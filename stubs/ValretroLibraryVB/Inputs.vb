@@ -44,8 +44,13 @@ Namespace ValretroLibraryVB
             Dim o As New ClsOutput_Collection
             o.AddHdr(level, title, title)
             o.AddBlank()
-            Dim names = UserInputEditor.EditableProperties(If(TypeOf part Is Collections.IList, part.GetType.GetProperty("Item").PropertyType, part.GetType)).Select(Function(p) p.Name.Replace("_", " "))
-            o.AddLine($"<P>{title}: the inputs are {String.Join(", ", names)}.")
+            Dim parts As New List(Of Object) From {part}
+            parts.AddRange(part.GetType.GetProperties.Where(Function(p) p.CanWrite AndAlso p.GetIndexParameters.Length = 0 AndAlso GetType(Collections.IList).IsAssignableFrom(p.PropertyType)).Select(Function(p) p.GetValue(part)))
+            For Each x In parts.OfType(Of IUserInput)
+                Dim type = If(TypeOf x Is Collections.IList, x.GetType.GetProperty("Item").PropertyType, x.GetType)
+                Dim names = UserInputEditor.EditableProperties(type).Select(Function(p) p.Name.Replace("_", " ")).ToList
+                If names.Count > 0 Then o.AddLine($"<P>{x.Title}{If(TypeOf x Is Collections.IList, " (one row each)", "")}: {String.Join(", ", names)}.")
+            Next
             o.AddBlank()
             Return o
         End Function
@@ -93,8 +98,8 @@ Namespace ValretroLibraryVB
             End Get
         End Property
         Public Property Parent As Object Implements IParent.Parent
-        Public Property EntitiesChanged As Boolean
-        Public Property ShowUC As Boolean
+        <XmlIgnore> Public Property EntitiesChanged As Boolean
+        <XmlIgnore> Public Property ShowUC As Boolean
 
         Public ReadOnly Property HasItems As Boolean
             Get
@@ -109,7 +114,7 @@ Namespace ValretroLibraryVB
             End Get
         End Property
 
-        Public Function Edit() As Boolean
+        Public Overridable Function Edit() As Boolean
             Return WPFUserInput.Edit(Me, Title)
         End Function
 

@@ -122,6 +122,23 @@ Namespace ValretroLibraryVB
         End Sub
     End Class
 
+    ''' <summary>The ladders, edited in one window with the platforms.</summary>
+    Public Class ClsLadders
+        Inherits ClsCollection(Of ClsAttachment)
+        <XmlIgnore> Public Property Platforms As ClsCollection(Of ClsAttachment)
+        Public Sub New()
+            MyBase.New("Ladders")
+        End Sub
+        Public Overrides Function Edit() As Boolean
+            Return WPFUserInput.Edit(New LaddersAndPlatforms With {.Ladders = Me, .Platforms = Platforms}, "Ladders and Platforms")
+        End Function
+    End Class
+
+    Public Class LaddersAndPlatforms
+        Public Property Ladders As ClsLadders
+        Public Property Platforms As ClsCollection(Of ClsAttachment)
+    End Class
+
     Public Class ClsPressure
         Inherits ClsItem
         ''' <summary>psi</summary>
@@ -205,7 +222,7 @@ Namespace ValretroLibraryVB
         Public Property StiffVerticals As New ClsCollection(Of ClsAttachment)("Vertical Stiffeners")
         Public Property StiffRings As New ClsStiffener_Collection
         Public Property Supports As New ClsCollection(Of ClsSupport)("Supports")
-        Public Property Ladders As New ClsCollection(Of ClsAttachment)("Ladders and Platforms")
+        Public Property Ladders As New ClsLadders
         Public Property Platforms As New ClsCollection(Of ClsAttachment)("Platforms")
         Public Property Piping As New ClsCollection(Of ClsAttachment)("Piping")
         Public Property Refractory As New ClsCollection(Of ClsAttachment)("Refractory / Insulation")
@@ -229,6 +246,7 @@ Namespace ValretroLibraryVB
 
         Public Sub New()
             Title = "Riser"
+            Ladders.Platforms = Platforms
         End Sub
 
         Public ReadOnly Property RiserStiffRings As ClsStiffener_Collection

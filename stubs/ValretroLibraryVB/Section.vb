@@ -72,7 +72,7 @@ Namespace ValretroLibraryVB
             Dim mean = (Comb_Ix + Comb_Iy) / 2, radius = Math.Sqrt(((Comb_Ix - Comb_Iy) / 2) ^ 2 + Comb_Ixy ^ 2)
             Comb_Imax = mean + radius
             Comb_Imin = mean - radius
-            Dim theta = 0.5 * Math.Atan2(-2 * Comb_Ixy, Comb_Ix - Comb_Iy)
+            Dim theta = If(radius <= mean * 0.000000001, 0, 0.5 * Math.Atan2(-2 * Comb_Ixy, Comb_Ix - Comb_Iy))
             Comb_PrincipalAngleWeak = theta * 180 / Math.PI
             Dim corners = SelectMany(Function(x) x.Corners).ToList
             Dim cy = corners.Max(Function(p) Math.Abs(p.Item2 - Comb_Yc)), cx = corners.Max(Function(p) Math.Abs(p.Item1 - Comb_Xc))

@@ -35,9 +35,9 @@ Namespace ValretroLibraryVB
             Return If(IsMetric, (value + Offset) * Factor, value)
         End Function
 
-        Public Function SendStrToForm(value As Double, Optional showUnits As Boolean = False, Optional trimZeros As Boolean = True) As String
-            Dim text = Math.Round(ToForm(value), Places).ToString("F" & Places, CultureInfo.InvariantCulture)
-            If trimZeros AndAlso text.Contains(".") Then text = text.TrimEnd("0"c).TrimEnd("."c)
+        ''' <summary>The value in the unit shown, with up to Places decimals.</summary>
+        Public Function SendStrToForm(value As Double, Optional showUnits As Boolean = False, Optional groupDigits As Boolean = False) As String
+            Dim text = Math.Round(ToForm(value), Places).ToString(If(groupDigits, "#,0.", "0.") & New String("#"c, Places), CultureInfo.InvariantCulture)
             Return If(showUnits, $"{text} {Units}", text)
         End Function
 
