@@ -5,6 +5,7 @@ Public Class BatchAutomationTests
 
     <Fact>
     Public Sub BatchMainFilesEachStackAndItsResultUnderTheDateAndMainSha()
+        TestHome.Use()
         ' The library's repository with a Main branch, where the code looks for it under the profile.
         Dim RepoPath = String.Format("{0}\source\repos\ValretroVB", Environment.GetFolderPath(Environment.SpecialFolder.UserProfile))
         Repository.Init(RepoPath)

@@ -4,6 +4,7 @@ Public Class BatchTests
     Implements IDisposable
 
     Public Sub New()
+        TestHome.Use()
         GlobalVariables.TestBatchReport = True
     End Sub
 

@@ -3,6 +3,7 @@ Imports System.IO
 Public Class CountPostDataTests
 
     Public Sub New()
+        TestHome.Use()
         GlobalBribeLor.StackSys = New ClsStackSys
     End Sub
 

@@ -16,6 +16,11 @@ Public Module TestHome
         Return home
     End Function
 
+    ''' <summary>Called first by each test class that reaches the settings or the user profile.</summary>
+    Public Sub Use()
+        Directory.CreateDirectory(Folder)
+    End Sub
+
     ''' <summary>A copy of a shipped demo stack in the test home.</summary>
     Public Function DemoCopy(demo As String, name As String) As String
         Dim copy = Path.Combine(Folder, name)
