@@ -154,7 +154,7 @@ Namespace ValretroLibraryVB
                 Settings.SetValue(Me.GetType.Name, p.Name, CStr(p.GetValue(Me)))
             Next
         End Sub
-        Public Overrides Function Edit() As Boolean
+        Protected Function EditSettings() As Boolean
             Load()
             If Not WPFUserInput.Edit(Me, Title) Then Return False
             Save()
@@ -168,10 +168,7 @@ Namespace ValretroLibraryVB
         Public Property Address As String = ""
         Public Property Phone As String = ""
         Public Shared Shadows Function Edit() As Boolean
-            Return New CompanyInfo With {.Title = "Company Information"}.EditSaved
-        End Function
-        Private Function EditSaved() As Boolean
-            Return MyBase.Edit
+            Return New CompanyInfo With {.Title = "Company Information"}.EditSettings
         End Function
     End Class
 
@@ -182,10 +179,7 @@ Namespace ValretroLibraryVB
         Public Property Location As String = ""
         Public Property Engineer As String = ""
         Public Shared Shadows Function Edit() As Boolean
-            Return New ProjectInfo With {.Title = "Project Information"}.EditSaved
-        End Function
-        Private Function EditSaved() As Boolean
-            Return MyBase.Edit
+            Return New ProjectInfo With {.Title = "Project Information"}.EditSettings
         End Function
     End Class
 
