@@ -66,16 +66,6 @@ Namespace ValretroLibraryVB
             Return Me
         End Function
 
-        ''' <summary>The headers of this report and of its sections, in order.</summary>
-        Public Function Headers() As List(Of String)
-            Dim list As New List(Of String)
-            For Each o In Me
-                If o.Kind = OutputKind.Header Then list.Add(o.Text)
-                If o.Kind = OutputKind.Section Then list.AddRange(o.Section.Headers)
-            Next
-            Return list
-        End Function
-
         ''' <summary>The report as readable text.</summary>
         Public Function ToText() As String
             Dim sb As New StringBuilder
