@@ -236,7 +236,7 @@ Partial Public Class WPFDampPadEst
         'Analyze each Param, get cost, compare against current min
         For i = 0 To CmbNumSeg.Items.Count - 1
             Dim NumSeg As Integer = CmbNumSeg.Items(i)
-            CmbNumSeg.Text = Str(NumSeg)
+            CmbNumSeg.Text = NumSeg.ToString
             For j = 0 To 1
                 'Select Radio Button for Plan
                 If j = 0 Then

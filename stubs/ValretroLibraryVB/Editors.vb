@@ -13,7 +13,7 @@ Namespace ValretroLibraryVB
 
         ''' <summary>The inputs of a type: public read/write values that the stack file keeps.</summary>
         Public Shared Function EditableProperties(type As Type) As List(Of PropertyInfo)
-            Return type.GetProperties(BindingFlags.Public Or BindingFlags.Instance).Where(Function(p) p.CanRead AndAlso p.CanWrite AndAlso p.GetIndexParameters.Length = 0 AndAlso ValueTypes.Contains(p.PropertyType) AndAlso p.GetCustomAttribute(Of XmlIgnoreAttribute) Is Nothing).ToList
+            Return type.GetProperties(BindingFlags.Public Or BindingFlags.Instance).Where(Function(p) p.CanRead AndAlso p.CanWrite AndAlso p.GetIndexParameters.Length = 0 AndAlso ValueTypes.Contains(p.PropertyType) AndAlso p.GetCustomAttribute(Of XmlIgnoreAttribute) Is Nothing AndAlso Not (p.DeclaringType.IsGenericType AndAlso p.DeclaringType.GetGenericTypeDefinition Is GetType(List(Of )))).ToList
         End Function
 
         ''' <summary>The path from a property to the number or flag it holds.</summary>
@@ -124,7 +124,7 @@ Namespace ValretroLibraryVB
                 Else
                     Dim text = CType(row.Item2, TextBox).Text
                     Select Case True
-                        Case p.PropertyType Is GetType(String) : p.SetValue(_source, text)
+                        Case p.PropertyType Is GetType(String) : If current IsNot Nothing OrElse text <> "" Then p.SetValue(_source, text)
                         Case p.PropertyType Is GetType(Double) : p.SetValue(_source, ValretroFunctions.StrVal(text))
                         Case p.PropertyType Is GetType(Integer) : p.SetValue(_source, CInt(ValretroFunctions.StrVal(text)))
                         Case p.PropertyType Is GetType(Units.Number) : CType(current, Units.Number).Value = ValretroFunctions.StrVal(text)

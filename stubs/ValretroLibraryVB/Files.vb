@@ -41,10 +41,19 @@ Namespace ValretroLibraryVB
 
         Public Sub OpenFile(extension As String, typeName As String, load As Action)
             Dim dlg As New OpenFileDialog With {.DefaultExt = extension, .Filter = Filter(extension, typeName)}
-            If dlg.ShowDialog = True Then
-                CurrentFileName = dlg.FileName
-                load()
-            End If
+            If dlg.ShowDialog = True Then LoadOrKeep(dlg.FileName, load)
+        End Sub
+
+        ''' <summary>Loads a file; one that can't be read is shown, and the current stack and file name stay.</summary>
+        Friend Sub LoadOrKeep(fileName As String, load As Action)
+            Dim previous = CurrentFileName
+            CurrentFileName = fileName
+            Try
+                load?.Invoke()
+            Catch ex As Exception
+                CurrentFileName = previous
+                ShowMessage(ex)
+            End Try
         End Sub
 
         Public Sub SaveFileMaster(saveNew As Action, saveAs As Action)
@@ -67,12 +76,12 @@ Namespace ValretroLibraryVB
             End If
         End Sub
 
-        ''' <summary>Yes saves and closes, No closes, Cancel keeps the program open.</summary>
+        ''' <summary>Yes saves and closes (unless the stack is still unnamed), No closes, Cancel keeps the program open.</summary>
         Public Function ConfirmExit(save As Action) As Boolean
             Select Case ValretroBox.Show("Do you want to save the current file before closing?", "Exit", MessageBoxButton.YesNoCancel)
                 Case MessageBoxResult.Yes
                     save()
-                    Return True
+                    Return Not String.IsNullOrEmpty(CurrentFileName)
                 Case MessageBoxResult.No
                     Return True
                 Case Else
@@ -103,8 +112,7 @@ Namespace ValretroLibraryVB
                 ValretroBox.Show($"The file {fileName} can no longer be found.", "Recent Files", MessageBoxButton.OK, MessageBoxImage.Warning)
                 Exit Sub
             End If
-            CurrentFileName = fileName
-            _load?.Invoke()
+            LoadOrKeep(fileName, _load)
         End Sub
 
         ''' <summary>Puts the current file at the top of the list and rebuilds the menu.</summary>

@@ -6,14 +6,25 @@ Imports System.Xml.Serialization
 
 Namespace ValretroLibraryVB
 
+    ''' <summary>A shape factor row: the factor from its elevation (ft).</summary>
+    Public Class ClsShapeFactor
+        Inherits ClsItem
+        Public Property Factor As Double
+    End Class
+
     Public Class ClsShapeFactors
         Inherits ClsInput
-        Public Property IsEntered As Boolean
         Public Property Override_Riser As New Units.Boolean
-        Public Property ShapeFactorCol As New ClsCollection(Of ClsAttachment)("Shape Factors")
+        Public Property ShapeFactorCol As New ClsCollection(Of ClsShapeFactor)("Shape Factors")
         Public Sub New()
             Title = "Shape Factors"
         End Sub
+        ''' <summary>Shape factors are entered when Override_Riser is set or rows are present.</summary>
+        Public ReadOnly Property IsEntered As Boolean
+            Get
+                Return Override_Riser.Value OrElse ShapeFactorCol.HasItems
+            End Get
+        End Property
     End Class
 
     Public Class ClsDynMode
@@ -220,6 +231,15 @@ Namespace ValretroLibraryVB
         Public Property Settings As New ClsSettings_Analysis
         Public Property Lift As New ClsLift
         Public Property LoadCombos As New ClsLoadCombo_Collection
+        ''' <summary>Keeps LoadCombos.Automatic in the stack file, which holds only the rows of a list.</summary>
+        Public Property LoadCombosAutomatic As Boolean
+            Get
+                Return LoadCombos.Automatic
+            End Get
+            Set(value As Boolean)
+                LoadCombos.Automatic = value
+            End Set
+        End Property
         Public Property Quote As New ClsQuote
         Public Property DynModeCol As New ClsCollection(Of ClsDynMode)("Modes")
         Public Property DynMode_Vortex As New ClsDynMode
@@ -325,6 +345,12 @@ Namespace ValretroLibraryVB
         Private Function ModelReport(title As String, corroded As Boolean) As ClsOutput_Collection
             Dim o As New ClsOutput_Collection
             o.AddHdr(0, title, title, FileMgmt.CurrentFileName)
+            For Each info As ClsSettingsInput In {New CompanyInfo, New ProjectInfo}
+                info.Load()
+                For Each p In UserInputEditor.EditableProperties(info.GetType).Where(Function(x) CStr(x.GetValue(info)) <> "")
+                    o.AddLine($"{p.Name}: {p.GetValue(info)}")
+                Next
+            Next
             o.AddBlank()
             o.AddLine($"Stack height: {Riser.Ht:0.###} ft")
             Dim i = 1

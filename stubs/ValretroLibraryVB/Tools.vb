@@ -144,7 +144,7 @@ Namespace ValretroLibraryVB
     ''' <summary>An input kept in the settings under its class name.</summary>
     Public MustInherit Class ClsSettingsInput
         Inherits ClsInput
-        Protected Sub Load()
+        Protected Friend Sub Load()
             For Each p In UserInputEditor.EditableProperties(Me.GetType).Where(Function(x) x.PropertyType Is GetType(String))
                 p.SetValue(Me, Settings.Value(Me.GetType.Name, p.Name, CStr(p.GetValue(Me))))
             Next

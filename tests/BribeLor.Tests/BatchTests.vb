@@ -15,6 +15,8 @@ Public Class BatchTests
 
     <Fact>
     Public Sub GoodFilePassesAndItsOutputCarriesTheFilesValues()
+        Settings.SetValue(NameOf(CompanyInfo), "Company", "Acme Stacks")
+        Settings.SetValue(NameOf(ProjectInfo), "Project", "Unit 7")
         Dim Output = GlobalVariables.UnitTestBatchPerFormAnalysis(TestHome.DemoCopy("Demo.stk", "Good.stk"))
 
         Assert.True(BatchTools.IsBatchProcessPassed)
@@ -23,6 +25,8 @@ Public Class BatchTests
         Assert.Contains("top elevation 70 ft, diameter 60 in, thickness 0.375 in", Text)
         Assert.Contains("Guyed: No", Text)
         Assert.Contains("Analysis: Linear", Text)
+        Assert.Contains("Company: Acme Stacks", Text)
+        Assert.Contains("Project: Unit 7", Text)
     End Sub
 
     <Theory>

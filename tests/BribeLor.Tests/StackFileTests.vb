@@ -31,6 +31,9 @@ Public Class StackFileTests
         R.Liner.Include.Value = True
         R.Floor.IsFloor = True
         S.RefElevs = New ClsReferenceElevations With {.Grade_Elev = 3}
+        S.LoadCombos.Automatic = False
+        S.LoadCombos.Add(New ClsLoadCombo With {.Description = "D + W"})
+        S.Codes.Shape_Factors.ShapeFactorCol.Add(New ClsShapeFactor With {.Elevation = 20, .Factor = 1.2})
 
         Dim Back = WriteAndRead(S, "RoundTrip.stk")
 
@@ -49,6 +52,10 @@ Public Class StackFileTests
         Assert.Equal({"Ring", "8", "Utility"}, {B.Baseplate.BaseplateType, B.Baseplate.Nbolt.Value.ToString, B.Flare.Type})
         Assert.True(B.Liner.Include.Value AndAlso B.Floor.IsFloor)
         Assert.Equal(3.0, GlobalVars.RefElevs.Grade_Elev)
+        Assert.False(Back.LoadCombos.Automatic)
+        Assert.Equal("D + W", Back.LoadCombos.Single.Description)
+        Assert.True(Back.Codes.Shape_Factors.IsEntered)
+        Assert.Equal(1.2, Back.Codes.Shape_Factors.ShapeFactorCol.Single.Factor)
     End Sub
 
     <Fact>
