@@ -345,13 +345,14 @@ Partial Public Class MainWindow
             .WorkingDirectory = repoPath
         }
 
-            Dim gitProcess As Process = Process.Start(psi)
-            ' Output is read to the end before WaitForExit, so a full output buffer cannot stall
-            ' the child process.
-            Dim branchName As String = gitProcess.StandardOutput.ReadToEnd().Trim()
-            gitProcess.WaitForExit()
+            Using gitProcess As Process = Process.Start(psi)
+                ' Output is read to the end before WaitForExit, so a full output buffer cannot stall
+                ' the child process.
+                Dim branchName As String = gitProcess.StandardOutput.ReadToEnd().Trim()
+                gitProcess.WaitForExit()
 
-            Return If(String.IsNullOrEmpty(branchName), "Unknown Branch", branchName)
+                Return If(String.IsNullOrEmpty(branchName), "Unknown Branch", branchName)
+            End Using
         Catch ex As Exception
             Return "Branch Not Found"
         End Try
@@ -955,7 +956,7 @@ Partial Public Class MainWindow
                 ValretroLogAppend("Lift Extraction Start")
 
                 ' Extract is True only around this save, so the extracted part is written. It is
-                ' reset before the file is read back.
+                ' reset before the file is read back, or on an error.
                 ValretroLibraryVB.LiftExtraction.Extract = True
                 SaveAsFile()
                 ValretroLogAppend("Lift Extraction Saved & Reloading File")
@@ -969,6 +970,7 @@ Partial Public Class MainWindow
             End If
 
         Catch ex As Exception
+            ValretroLibraryVB.LiftExtraction.Extract = False
             ValretroLogAppend($"Lift Extraction Error: {ex.Message}")
             ShowMessage(ex)
         End Try

@@ -163,7 +163,7 @@ Public Module StackVersionHistory
                         "fix strake pitch/thickness check for output"
 }))
         retVal.Add(ValretroFunctions.VersionRelease(5735, "December 31, 2024", {
-                        vbCrLf & "                Fix error with settings for international versions of windows"
+                        "Fix error with settings for international versions of windows"
 }))
         retVal.Add(ValretroFunctions.VersionRelease(5734, "December 27, 2024", {
                         "Breach reinforcement wasn't working when stiffener was a custom shape",
@@ -302,11 +302,11 @@ Public Module StackVersionHistory
                             "Fix FileIO for Design Code - Euro Code wind loads for Destination",
                             "Reaction Max Summary was not consolidating DM that had multiple guy wires attached"
 }))
-        retVal.Add(ValretroFunctions.VersionRelease(5709, "June 26, 2024)", {
+        retVal.Add(ValretroFunctions.VersionRelease(5709, "June 26, 2024", {
                             "Fix issue with STS-1 for lifting analysis where allowable stress wasn't being populated",
                             "Max reaction summary wasn't including guy wire deadmen"
 }))
-        retVal.Add(ValretroFunctions.VersionRelease(5708, "June 25, 2024)", {
+        retVal.Add(ValretroFunctions.VersionRelease(5708, "June 25, 2024", {
                             "Fix Application Error when changing Guy Lug to None",
                             "Fix window sizing on Guy Lug",
                             "Fix Validation issues on Guy Lug, Structural Flange, and Nozzle Loads",
@@ -327,7 +327,6 @@ Public Module StackVersionHistory
     "Improve performance and fix issues related to Placement and Sizing sliders",
     "Lifting analysis wasn't populating Cold Allowable stress and so it threw error",
     "Fix validation errors shown with springs, even when springs not utilized",
-    "Improve performance and fix issues related to Placement and Sizing sliders",
     "Fix 'DeferRefresh' is not allowed error"
         }))
         retVal.Add(ValretroFunctions.VersionRelease(5705, "June 06, 2024", {
@@ -1353,12 +1352,11 @@ Public Module StackVersionHistory
         o.AddBlank()
         o.AddLineMulti($"• Correction to Euro wind which was always using Clat from the National Annex for BS", , , , , 105)
         o.AddLineMulti($"• Clean up output for Euro Wind to use greek letters, subscripts and superscripts", , , , , 105)
-        o.AddLineMulti($"• Correction to Euro wind which was always using Clat from the National Annex for BS", , , , , 105)
         o.AddLineMulti($"• Re-design stiffener form to be more stable and user friendly", , , , , 105)
         o.AddLineMulti($"• Add ability to define a custom stiffener using rectangles", , , , , 105)
         ' The unit values inside the brackets are note text only. Nothing in this module uses
         ' them.
-        o.AddLineMulti($"• Minimum element size of 0.1 ft [0.03408 m] was decreased to 0.02 ft [0.0061 m]. This will have minor impact to some calculations, but gives more accuracy when elevations are close together on input since they no longer need to be consolidated to every 0.1 ft but now can be 0.02 ft.", , , , , 105)
+        o.AddLineMulti($"• Minimum element size of 0.1 ft [0.03048 m] was decreased to 0.02 ft [0.0061 m]. This will have minor impact to some calculations, but gives more accuracy when elevations are close together on input since they no longer need to be consolidated to every 0.1 ft but now can be 0.02 ft.", , , , , 105)
         o.AddLineMulti($"• Allow a conical transition to be used at the very top of the stack.", , , , , 105)
         o.AddLineMulti($"• Allow conical transition to be added to the very bottom of the stack.", , , , , 105)
         o.AddBlank()
@@ -1559,7 +1557,6 @@ Public Module StackVersionHistory
         o.AddLineMulti($"• Fix input echo of baseplate TOC entry", , , , , 105)
         o.AddLineMulti($"• Fixed warning when # of supports > 1 and STS wind load method is not disabled", , , , , 105)
         o.AddLineMulti($"• Refractory weights for nozzle showing as NaN", , , , , 105)
-        o.AddLineMulti($"• Fix ability to change air density, and NBCC analysis used inconsistent values", , , , , 105)
         o.AddLineMulti($"• BS En 1993-3-2 incorrectly showed ASD analysis when it was actually using Limit states", , , , , 105)
         o.AddBlank()
         Return o.With()

@@ -140,6 +140,7 @@ Partial Public Class WPFDampPadEst
     End Sub
 
     Private Sub BtnExcel_Click(sender As Object, e As System.EventArgs) Handles BtnExcel.Click
+        Dim workbook As XLWorkbook = Nothing
         Try
             If Me.IsLoading Then Exit Sub
 
@@ -167,7 +168,7 @@ Partial Public Class WPFDampPadEst
                 If _excel = "" Or _excel = "*" Then Exit Sub
             End If
 
-            Dim workbook = New XLWorkbook(_excel)
+            workbook = New XLWorkbook(_excel)
             Dim supportws As IXLWorksheet = workbook.Worksheet("Damping Pad")
             supportws.Range("Pad_OD").Value = Me.DP.BP.OD.Inches.Value
             supportws.Range("Pad_ID").Value = Me.DP.BP.ID.Inches.Value
@@ -217,6 +218,7 @@ Partial Public Class WPFDampPadEst
         Catch ex As Exception
             WPFError.ShowMessage(ex)
         Finally
+            workbook?.Dispose()
             GC.Collect()
             GC.WaitForPendingFinalizers()
         End Try

@@ -186,10 +186,13 @@ Public Class WPFSettings
 
                 If .Nonlinear Then
                     .LoadSteps = Convert.ToInt32(ValretroFunctions.StrVal(TxtSteps.Text))
-                    ' The step count is capped at 20.
+                    ' The step count is capped at 20, and a count below 1 becomes 10, as for a guyed stack.
                     If .LoadSteps > 20 Then
                         .LoadSteps = 20
                         ValretroBox.Show("The maximum number of loads steps is 20, so the value has been changed to 20.", "", MessageBoxButton.OK, MessageBoxImage.None, MessageBoxResult.None, "Yes", "No", "Cancel")
+                    ElseIf .LoadSteps < 1 Then
+                        .LoadSteps = 10
+                        ValretroBox.Show("The number of load steps must be at least 1, so the value has been changed to 10.", "", MessageBoxButton.OK, MessageBoxImage.None, MessageBoxResult.None, "Yes", "No", "Cancel")
                     End If
                 Else
                     .LoadSteps = If(IsGap, 1, 10)

@@ -135,7 +135,11 @@ Public Class WPFShellProps
                     'Zoom the workspace
                     Eyeshot2D.VPDesign.ZoomFit()
                 Catch ex As Exception
-
+                    ' A section that fails leaves no table, so no stale or unset values are shown.
+                    WPFError.ShowMessage(ex)
+                    ListofShells.Clear()
+                    GridMain.Children.Clear()
+                    Exit Sub
                 End Try
 
                 'Determine the section properties of a perfect cylinder
@@ -223,6 +227,7 @@ Public Class WPFShellProps
                 If Not GridMain Is Nothing Then
                     'Clear anything out
                     GridMain.RowDefinitions.Clear()
+                    GridMain.Children.Clear()
 
                     'Add a rows to the grid
                     Dim RowMain As New System.Windows.Controls.RowDefinition
@@ -402,6 +407,7 @@ Public Class WPFShellProps
             End Using
 
         End If
+        workbook.Dispose()
 
     End Sub
 
