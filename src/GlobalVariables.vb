@@ -2,21 +2,21 @@ Imports ValretroLibraryVB
 Public Module GlobalVariables
     Public Property TestBatchReport As Boolean = False
 
-    Public Function UnitTestBatchPerFormAnalysis(fileName1 As String) As ClsOutput_Collection
-        BatchPerFormAnalysisLocal(fileName1)
+    Public Function UnitTestBatchPerformAnalysis(fileName As String) As ClsOutput_Collection
+        BatchPerformAnalysisLocal(fileName)
         Return GlobalBribeLor.StackSys.OutputRisers
     End Function
 
-    Public Sub BatchPerFormAnalysisLocal(fileName1 As String)
+    Public Sub BatchPerformAnalysisLocal(fileName As String)
         Try
             ' Or evaluates both sides. An empty name or a bare ".STK" is flagged as failed without
             ' loading. A null name throws and is flagged in the catch.
-            If fileName1.Length <= 0 Or fileName1.ToUpper = ".STK" Then
+            If fileName.Length <= 0 Or fileName.ToUpper = ".STK" Then
                 BatchTools.IsBatchProcessPassed = False
             Else
                 ' Set to passed before the work starts; any exception below resets it.
                 BatchTools.IsBatchProcessPassed = True
-                FileMgmt.CurrentFileName = fileName1
+                FileMgmt.CurrentFileName = fileName
                 GlobalBribeLor.ReadStackSys()
 
                 If GlobalVars.IsLiftAnalysis Then
@@ -25,21 +25,21 @@ Public Module GlobalVariables
                 Else
                     CType(GlobalBribeLor.StackSys.Riser, RiserUI)?.RiserStiffRings.Setup(GlobalBribeLor.StackSys.Codes.Code_Stress, True, True)
 
-                    Dim cdi As Boolean = False
-                    Dim issbu As Boolean = False
-                    If UCase(GlobalBribeLor.StackSys.Settings.InstallationTemperature.ToString.Trim) = "DP" Then cdi = True
+                    Dim DesignInstall As Boolean = False
+                    Dim IsRetirement As Boolean = False
+                    If UCase(GlobalBribeLor.StackSys.Settings.InstallationTemperature.ToString.Trim) = "DP" Then DesignInstall = True
                     ' The check is trimmed and case-insensitive. "RT" selects the retirement
                     ' analysis; "DP" is passed to the main analysis.
-                    If UCase(GlobalBribeLor.StackSys.Settings.InstallationTemperature.ToString.Trim) = "RT" Then issbu = True
+                    If UCase(GlobalBribeLor.StackSys.Settings.InstallationTemperature.ToString.Trim) = "RT" Then IsRetirement = True
 
                     GlobalBribeLor.StackSys.Settings.StaadPro = False
-                    If CType(GlobalBribeLor.StackSys.Riser, ClsRiser).IsGuyed Then
+                    If GlobalBribeLor.StackSys.Riser.IsGuyed Then
                         GlobalBribeLor.StackSys.Settings.Nonlinear = True
                         ' Guyed risers always run nonlinear, and step counts below 1 become 10.
                         If GlobalBribeLor.StackSys.Settings.LoadSteps < 1 Then GlobalBribeLor.StackSys.Settings.LoadSteps = 10
                     End If
 
-                    If issbu Then GlobalBribeLor.StackSys.OutputRisers = GlobalBribeLor.StackSys.AnalysisRetirement Else GlobalBribeLor.StackSys.OutputRisers = GlobalBribeLor.StackSys.AnalysisMain(cdi, False)
+                    If IsRetirement Then GlobalBribeLor.StackSys.OutputRisers = GlobalBribeLor.StackSys.AnalysisRetirement Else GlobalBribeLor.StackSys.OutputRisers = GlobalBribeLor.StackSys.AnalysisMain(DesignInstall, False)
                 End If
 
                 ' Results are saved before the report, so a report failure still leaves the file
@@ -47,7 +47,7 @@ Public Module GlobalVariables
                 GlobalBribeLor.StackSys.FileIOTop("WRITE")
 
                 If Not TestBatchReport Then
-                    BatchTools.GenerateReport(fileName1, GlobalBribeLor.StackSys.OutputRisers)
+                    BatchTools.GenerateReport(fileName, GlobalBribeLor.StackSys.OutputRisers)
                 End If
             End If
         Catch ex As Exception

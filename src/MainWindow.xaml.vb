@@ -1070,14 +1070,14 @@ Partial Public Class MainWindow
     Private Sub MenuValretroToolsBatchTools_Click(sender As Object, e As RoutedEventArgs) Handles MenuValretroToolsBatchTools.Click
         ' Graphics updating is off during batch processing and turned back on afterwards.
         Eyeshot3D.ShowModelUpdates = False '** Turn off graphics updating
-        BatchTools.BatchPerformAnalysis = AddressOf GlobalVariables.BatchPerFormAnalysisLocal
+        BatchTools.BatchPerformAnalysis = AddressOf GlobalVariables.BatchPerformAnalysisLocal
         BatchToolProcess("*.stk")
         Eyeshot3D.ShowModelUpdates = True
     End Sub
 
     Private Sub MenuValretroToolsBatchToolsPostProcessing_Click(sender As Object, e As EventArgs) Handles MenuValretroToolsBatchToolsPostProcessing.Click
         Dim P As New ValretroLibraryVB.BatchPost
-        BatchTools.BatchPerformAnalysis = AddressOf GlobalVariables.BatchPerFormAnalysisLocal
+        BatchTools.BatchPerformAnalysis = AddressOf GlobalVariables.BatchPerformAnalysisLocal
         If WPFUserInput.Edit(P, "Batch Post Processing") Then
             P.SaveSettings()
         End If

@@ -17,7 +17,7 @@ Public Module StackBatchAutomation
     Public Sub AutomatedBatch()
         IsBatchAutomation = True
 
-        BatchTools.BatchPerformAnalysis = New Action(Of String)(AddressOf GlobalVariables.BatchPerFormAnalysisLocal)
+        BatchTools.BatchPerformAnalysis = New Action(Of String)(AddressOf GlobalVariables.BatchPerformAnalysisLocal)
 
         ' Must run before the folder name is built, since it fills gitShaShort.
         GetMainGitID()

@@ -17,7 +17,7 @@ Public Class BatchTests
     Public Sub GoodFilePassesAndItsOutputCarriesTheFilesValues()
         Settings.SetValue(NameOf(CompanyInfo), "Company", "Acme Stacks")
         Settings.SetValue(NameOf(ProjectInfo), "Project", "Unit 7")
-        Dim Output = GlobalVariables.UnitTestBatchPerFormAnalysis(TestHome.DemoCopy("Demo.stk", "Good.stk"))
+        Dim Output = GlobalVariables.UnitTestBatchPerformAnalysis(TestHome.DemoCopy("Demo.stk", "Good.stk"))
 
         Assert.True(BatchTools.IsBatchProcessPassed)
         Dim Text = Output.ToText
@@ -38,7 +38,7 @@ Public Class BatchTests
         FileMgmt.CurrentFileName = "Current.stk"
         BatchTools.IsBatchProcessPassed = True
 
-        GlobalVariables.BatchPerFormAnalysisLocal(Name)
+        GlobalVariables.BatchPerformAnalysisLocal(Name)
 
         Assert.False(BatchTools.IsBatchProcessPassed)
         Assert.Same(Current, GlobalBribeLor.StackSys)
@@ -47,7 +47,7 @@ Public Class BatchTests
 
     <Fact>
     Public Sub MissingFileFails()
-        GlobalVariables.BatchPerFormAnalysisLocal(Path.Combine(TestHome.Folder, "NoSuchStack.stk"))
+        GlobalVariables.BatchPerformAnalysisLocal(Path.Combine(TestHome.Folder, "NoSuchStack.stk"))
 
         Assert.False(BatchTools.IsBatchProcessPassed)
     End Sub
@@ -60,7 +60,7 @@ Public Class BatchTests
         GlobalBribeLor.StackSys.Settings.Nonlinear = False
         GlobalBribeLor.StackSys.FileIOTop("WRITE")
 
-        Dim Output = GlobalVariables.UnitTestBatchPerFormAnalysis(FileMgmt.CurrentFileName)
+        Dim Output = GlobalVariables.UnitTestBatchPerformAnalysis(FileMgmt.CurrentFileName)
 
         Assert.True(BatchTools.IsBatchProcessPassed)
         Assert.True(GlobalBribeLor.StackSys.Settings.Nonlinear)
@@ -76,7 +76,7 @@ Public Class BatchTests
         GlobalBribeLor.StackSys.FileIOTop("WRITE")
         GlobalVars.IsLiftAnalysis = True
 
-        Dim Output = GlobalVariables.UnitTestBatchPerFormAnalysis(FileMgmt.CurrentFileName)
+        Dim Output = GlobalVariables.UnitTestBatchPerformAnalysis(FileMgmt.CurrentFileName)
 
         Assert.True(BatchTools.IsBatchProcessPassed)
         Assert.Equal("Stack Lifting Analysis", Output.First.Text)
@@ -88,7 +88,7 @@ Public Class BatchTests
         GlobalVariables.TestBatchReport = False
         Dim Stack = TestHome.DemoCopy("Demo.stk", "Report.stk")
 
-        GlobalVariables.BatchPerFormAnalysisLocal(Stack)
+        GlobalVariables.BatchPerformAnalysisLocal(Stack)
 
         Assert.Contains("Stack height: 100 ft", File.ReadAllText(BatchTools.ReportFileName(Stack)))
     End Sub
