@@ -366,9 +366,9 @@ Public Class WPFSettings
 
     End Sub
 
-    Private Sub UpdateCheckWarnings(edit1 As CustomErrorType.EditDelegate)
+    Private Sub UpdateCheckWarnings(editError As CustomErrorType.EditDelegate)
 
-        edit1.Invoke
+        editError.Invoke
         CheckWarnings()
 
     End Sub
@@ -469,15 +469,15 @@ Public Class WPFSettings
     ''' <summary>
     ''' Element size takes no sign, the step count is an integer, and temperature may be negative.
     ''' </summary>
-    Private Sub NumericInput_Handler(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles TxtES.PreviewKeyDown
+    Private Sub TxtES_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles TxtES.PreviewKeyDown
         TextBoxValidator.DoubleNoSign(sender, e)
     End Sub
 
-    Private Sub NumericInput1_Handler(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles TxtSteps.PreviewKeyDown
+    Private Sub TxtSteps_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles TxtSteps.PreviewKeyDown
         TextBoxValidator.IntegerSign(sender, e)
     End Sub
 
-    Private Sub NumericInput2_Handler(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles TxtInstTemp.PreviewKeyDown
+    Private Sub TxtInstTemp_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles TxtInstTemp.PreviewKeyDown
         TextBoxValidator.DoubleSign(sender, e)
     End Sub
 
@@ -487,16 +487,16 @@ Public Class WPFSettings
 
     Private Sub BtnHelp_Click(sender As Object, e As RoutedEventArgs) Handles BtnHelp.Click
 
-        Dim HElp As ClsOutput_Collection
+        Dim HelpOutput As ClsOutput_Collection
 
         If AnalysisTypeComboBox.SelectedIndex = 0 Then
-            HElp = ClsSettings_Analysis.Help(0, HorizontalAlignment.Center)
+            HelpOutput = ClsSettings_Analysis.Help(0, HorizontalAlignment.Center)
         Else
-            HElp = StackSys.Lift.Help(0, HorizontalAlignment.Center)
+            HelpOutput = StackSys.Lift.Help(0, HorizontalAlignment.Center)
         End If
 
         ' The title ends in a space, so this reads "BribeLor Analysis Settings Help".
-        ViewHelp($"{Me.Title}Analysis Settings Help", HElp)
+        ViewHelp($"{Me.Title}Analysis Settings Help", HelpOutput)
 
     End Sub
 
@@ -529,7 +529,7 @@ Public Class WPFSettings
 
     Private Sub AnalysisTypeComboBox_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles AnalysisTypeComboBox.SelectionChanged
 
-        If StandardAnalsis IsNot Nothing AndAlso GridUC IsNot Nothing Then
+        If StandardAnalysis IsNot Nothing AndAlso GridUC IsNot Nothing Then
             Dim AnalysisIsStandard = AnalysisTypeComboBox.SelectedIndex = 0
 
             ' Same flag logic as the constructor: lift and WPF-only validation run only in lifting
@@ -538,7 +538,7 @@ Public Class WPFSettings
             DisableLiftValidation = AnalysisIsStandard
             DisableWPFOnlyValidation = AnalysisIsStandard
 
-            StandardAnalsis.Visibility = AnalysisIsStandard.ToVisibility
+            StandardAnalysis.Visibility = AnalysisIsStandard.ToVisibility
             GridUC.Visibility = (Not AnalysisIsStandard).ToVisibility
             UpdateValretroToolItems()
             CheckWarnings()
