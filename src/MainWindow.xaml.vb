@@ -277,7 +277,7 @@ Partial Public Class MainWindow
             MenuBoundaryConditions.IsChecked = R.Supports.Count > 0
             MenuLadderPlatform.IsChecked = R.Ladders.Count > 0 Or R.Platforms.Count > 0
             MenuPiping.IsChecked = R.Piping.Count > 0
-            MenuRefactoryInsulation.IsChecked = R.Refractory.Count > 0
+            MenuRefractoryInsulation.IsChecked = R.Refractory.Count > 0
             MenuUniform.IsChecked = R.GenAttachUni.Count > 0
             MenuConcentrated.IsChecked = R.GenAttachConc.Count > 0
             MenuGeneralAttachments.IsChecked = R.GenAttachUni.Count + R.GenAttachConc.Count > 0
@@ -296,7 +296,7 @@ Partial Public Class MainWindow
             MenuFloor.IsChecked = R.Floor.IsFloor
             MenuStructuralFlanges.IsChecked = R.StrucFlanges.Count > 0
             MenuFieldWelds.IsChecked = R.FieldWelds.Count > 0
-            MenuFieldSPlices.IsChecked = MenuStructuralFlanges.IsChecked OrElse MenuFieldWelds.IsChecked
+            MenuFieldSplices.IsChecked = MenuStructuralFlanges.IsChecked OrElse MenuFieldWelds.IsChecked
 
             ValretroLogAppend("BribeLor.MainMenu.UpdateMainMenu R.StackDrawing Start")
             ' The redraw runs last, so it sees every change made before this call.
@@ -819,7 +819,7 @@ Partial Public Class MainWindow
         End Try
     End Sub
 
-    Sub MenuRefactoryInsulation_Click(ByVal Sender As System.Object, ByVal w As System.Windows.RoutedEventArgs) Handles MenuRefactoryInsulation.Click
+    Sub MenuRefractoryInsulation_Click(ByVal Sender As System.Object, ByVal w As System.Windows.RoutedEventArgs) Handles MenuRefractoryInsulation.Click
         Try
             If R.Refractory.Edit() Then UpdateMainMenu()
 
@@ -980,7 +980,7 @@ Partial Public Class MainWindow
         ' Checks are set before editing. UpdateMainMenu recomputes them from the collection counts
         ' afterwards.
         MenuStructuralFlanges.IsChecked = True
-        MenuFieldSPlices.IsChecked = True
+        MenuFieldSplices.IsChecked = True
 
         Try
             If R.StrucFlanges.Edit Then UpdateMainMenu()
@@ -997,7 +997,7 @@ Partial Public Class MainWindow
             R.FieldWelds.SortDescending()
 
             MenuFieldWelds.IsChecked = True
-            MenuFieldSPlices.IsChecked = True
+            MenuFieldSplices.IsChecked = True
         End If
     End Sub
 
